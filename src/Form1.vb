@@ -297,9 +297,14 @@ Public Class Form1
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' Stop first so the check runs only once. It runs on the first tick, after Load has
-        ' returned.
+        ' returned. If versiones.cfg cannot be downloaded, the form closes as without a connection.
         Timer1.Stop()
-        secuenciador()
+        Try
+            secuenciador()
+        Catch ex As System.Net.WebException
+            MsgBox("La conexión a internet no está disponible" + Chr(13) + Chr(10) + "Inténtelo más tarde")
+            Application.Exit()
+        End Try
 
     End Sub
 End Class

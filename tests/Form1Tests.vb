@@ -90,6 +90,32 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub SinVersionesCfgAvisaYCierra()
+        ' The site answers the ping but not the download: the message shows, and OK closes the form.
+        File.Delete(Path.Combine(sitio, "versiones.cfg"))
+        Dim avisos As Integer = 0
+        Dim reloj As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler reloj.Tick, Sub()
+                                   For Each aviso As Form In Application.OpenForms.OfType(Of Form).Where(Function(f) f IsNot formulario).ToList()
+                                       avisos += 1
+                                       aviso.Close()
+                                   Next
+                               End Sub
+        reloj.Start()
+        formulario = versionFichero.My.MyProject.Forms.Form1
+        formulario.Show()
+        Dim limite As Date = Now.AddSeconds(15)
+        Do Until formulario.IsDisposed OrElse Now > limite
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        reloj.Stop()
+
+        Assert.Equal(1, avisos)
+        Assert.True(formulario.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub ActualizacionPendienteMuestraDescargar()
         ComprobarConInstalacionNormal("Farmatic#5.2.1" & vbCrLf & "Modulo#3.2.0" & vbCrLf)
 
