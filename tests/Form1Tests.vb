@@ -36,13 +36,18 @@ Public Class Form1Tests
         File.Copy(Path.Combine(raiz, "run", "C:\Program Files\Farmatic\Bin\" & origen), "C:\" & carpeta & "\Farmatic\Bin\" & fichero)
     End Sub
 
-    ''' <summary>Serves versiones.cfg, opens the form as the program does and waits for the check.</summary>
+    ''' <summary>Serves versiones.cfg and opens the form.</summary>
     Private Sub Comprobar(ByVal versiones As String)
         File.WriteAllText(Path.Combine(sitio, "versiones.cfg"), versiones)
+        Abrir()
+    End Sub
+
+    ''' <summary>Opens the form as the program does and waits until the check has run or the form has closed.</summary>
+    Private Sub Abrir()
         formulario = versionFichero.My.MyProject.Forms.Form1
         formulario.Show()
         Dim limite As Date = Now.AddSeconds(15)
-        Do While formulario.TextBox3.BackColor = SystemColors.ActiveCaptionText AndAlso Now < limite
+        Do While formulario.TextBox3.BackColor = SystemColors.ActiveCaptionText AndAlso Not formulario.IsDisposed AndAlso Now < limite
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop
@@ -102,13 +107,7 @@ Public Class Form1Tests
                                    Next
                                End Sub
         reloj.Start()
-        formulario = versionFichero.My.MyProject.Forms.Form1
-        formulario.Show()
-        Dim limite As Date = Now.AddSeconds(15)
-        Do Until formulario.IsDisposed OrElse Now > limite
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        Abrir()
         reloj.Stop()
 
         Assert.Equal(1, avisos)
