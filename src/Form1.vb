@@ -262,7 +262,7 @@ Public Class Form1
         If status = True Then
             Timer1.Start()
         Else
-            MsgBox("La conexión a internet no está disponible" + Chr(13) + Chr(10) + "Inténtelo más tarde")
+            MsgBox("La conexión a internet no está disponible" + vbCrLf + "Inténtelo más tarde")
             ' Without a connection the form closes before Timer1 ever starts.
             Application.Exit()
         End If
@@ -302,7 +302,7 @@ Public Class Form1
         Try
             secuenciador()
         Catch ex As System.Net.WebException
-            MsgBox("La conexión a internet no está disponible" + Chr(13) + Chr(10) + "Inténtelo más tarde")
+            MsgBox("La conexión a internet no está disponible" + vbCrLf + "Inténtelo más tarde")
             Application.Exit()
         End Try
 
