@@ -274,13 +274,10 @@ Public Class Form1
     ''' Izd("Modulo#3", 6) gives "Modulo".
     ''' </summary>
     Private Function Izd(ByVal texto As String, ByVal cant As Integer) As String
-        Dim t As String = ""
-
         If cant > Len(texto) Then
             cant = Len(texto)
         End If
-        t = Mid(texto, 1, cant)
-        Return t
+        Return Mid(texto, 1, cant)
     End Function
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
