@@ -26,7 +26,7 @@ Public Class Form1
 
 
     Private Function comprobarFarmatic()
-        Dim versionEncotrada As String = ""
+        Dim versionEncontrada As String = ""
 
         Dim ficheroOriginal As String
         Dim ficheroOriginal2 As String
@@ -42,20 +42,20 @@ Public Class Form1
 
         ' The first path that exists wins. If none exists, the result is an empty string.
         If My.Computer.FileSystem.FileExists(ficheroOriginal) = True Then
-            versionEncotrada = FileVersion(ficheroOriginal)
+            versionEncontrada = FileVersion(ficheroOriginal)
 
         ElseIf My.Computer.FileSystem.FileExists(ficheroOriginal2) = True Then
-            versionEncotrada = FileVersion(ficheroOriginal2)
+            versionEncontrada = FileVersion(ficheroOriginal2)
 
         ElseIf My.Computer.FileSystem.FileExists(ficheroOriginal3) = True Then
-            versionEncotrada = FileVersion(ficheroOriginal3)
+            versionEncontrada = FileVersion(ficheroOriginal3)
 
         ElseIf My.Computer.FileSystem.FileExists(ficheroOriginal4) = True Then
-            versionEncotrada = FileVersion(ficheroOriginal4)
+            versionEncontrada = FileVersion(ficheroOriginal4)
 
         End If
 
-        Return versionEncotrada
+        Return versionEncontrada
 
     End Function
 
